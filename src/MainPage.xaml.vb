@@ -17,12 +17,12 @@ Partial Public Class MainPage
 
     Private ExitCenterPoint As Point
     ''' <summary>
-    ''' Keyframe times are in milliseconds and must stay ascending. KeytimeValue_3 is overwritten by
+    ''' Keyframe times are in milliseconds and must stay ascending. EndKeytimeValue is overwritten by
     ''' both mouse handlers before any animation is built.
     ''' </summary>
-    Private KeytimeValue_1 As Double = 0
-    Private KeytimeValue_2 As Double = 1
-    Private KeytimeValue_3 As Double = 3000
+    Private StartKeytimeValue As Double = 0
+    Private PeakKeytimeValue As Double = 1
+    Private EndKeytimeValue As Double = 3000
     Private FrequencyValue As Double = 6
     Private MagnitudeValue As Double = 0.07
 
@@ -33,7 +33,7 @@ Partial Public Class MainPage
 
         ' This must be set before AddRippleEffect, since CreateAnimation reads it when building
         ' the keyframes. Here the leave ripple dies out in 1 second.
-        KeytimeValue_3 = 1000
+        EndKeytimeValue = 1000
         AddRippleEffect(FlexibleGrid, ExitCenterPoint)
 
     End Sub
@@ -41,7 +41,7 @@ Partial Public Class MainPage
     Private Sub FlexibleGrid_MouseMove(sender As System.Object, e As System.Windows.Input.MouseEventArgs) Handles FlexibleGrid.MouseMove
 
         ' Each move starts a new ripple that takes 60 seconds to fade out.
-        KeytimeValue_3 = 60000
+        EndKeytimeValue = 60000
         AddRippleEffect(FlexibleGrid, GetFlexibleCenterPoint(FlexibleGrid, e.GetPosition(FlexibleGrid)))
 
     End Sub
@@ -107,11 +107,11 @@ Partial Public Class MainPage
         flexibleRippleAnimationFrequency = New DoubleAnimationUsingKeyFrames()
 
         'Creates 3 Keyframe 
-        easingDoubleKeyFrame1 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(KeytimeValue_1)), .Value = 30}
+        easingDoubleKeyFrame1 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(StartKeytimeValue)), .Value = 30}
         ' Frequency starts at 30, drops to FrequencyValue within 1 ms, then eases to 0 by
-        ' KeytimeValue_3.
-        easingDoubleKeyFrame2 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(KeytimeValue_2)), .Value = FrequencyValue, .EasingFunction = New SineEase() With {.EasingMode = EasingMode.EaseIn}}
-        easingDoubleKeyFrame3 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(KeytimeValue_3)), .Value = 0, .EasingFunction = New SineEase() With {.EasingMode = EasingMode.EaseIn}}
+        ' EndKeytimeValue.
+        easingDoubleKeyFrame2 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(PeakKeytimeValue)), .Value = FrequencyValue, .EasingFunction = New SineEase() With {.EasingMode = EasingMode.EaseIn}}
+        easingDoubleKeyFrame3 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(EndKeytimeValue)), .Value = 0, .EasingFunction = New SineEase() With {.EasingMode = EasingMode.EaseIn}}
 
         'Add the keyfame to the Animation
         flexibleRippleAnimationFrequency.KeyFrames.Add(easingDoubleKeyFrame1)
@@ -121,11 +121,11 @@ Partial Public Class MainPage
         flexibleRippleAnimationMagnitude = New DoubleAnimationUsingKeyFrames()
 
         'Creates 3 Keyframe 
-        easingDoubleKeyFrame4 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(KeytimeValue_1)), .Value = 0}
-        easingDoubleKeyFrame5 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(KeytimeValue_2)), .Value = MagnitudeValue, .EasingFunction = New SineEase() With {.EasingMode = EasingMode.EaseIn}}
+        easingDoubleKeyFrame4 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(StartKeytimeValue)), .Value = 0}
+        easingDoubleKeyFrame5 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(PeakKeytimeValue)), .Value = MagnitudeValue, .EasingFunction = New SineEase() With {.EasingMode = EasingMode.EaseIn}}
         ' BackEase in first pulls the magnitude slightly above MagnitudeValue before it falls to
         ' 0, so the ripple swells briefly before fading.
-        easingDoubleKeyFrame6 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(KeytimeValue_3)), .Value = 0, .EasingFunction = New BackEase() With {.EasingMode = EasingMode.EaseIn, .Amplitude = 1}}
+        easingDoubleKeyFrame6 = New EasingDoubleKeyFrame With {.KeyTime = KeyTime.FromTimeSpan(TimeSpan.FromMilliseconds(EndKeytimeValue)), .Value = 0, .EasingFunction = New BackEase() With {.EasingMode = EasingMode.EaseIn, .Amplitude = 1}}
 
         'Add the keyfame to the Animation
         flexibleRippleAnimationMagnitude.KeyFrames.Add(easingDoubleKeyFrame4)
