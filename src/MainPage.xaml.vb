@@ -76,9 +76,7 @@ Partial Public Class MainPage
         ' Effect. Each call replaces the previous effect.
         element.Effect = flexibleRippleEffect
 
-        Dim flexibleRippleEffectStoryboard As Storyboard = CreateAnimation(element)
-
-        PlayFlexibleAnimation(flexibleRippleEffectStoryboard)
+        PlayFlexibleAnimation(CreateAnimation(element))
 
     End Sub
 
